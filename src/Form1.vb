@@ -25,11 +25,14 @@ Public Class Form1
             Select Case Fullscreen
                 Case False
                     Me.FormBorderStyle = Windows.Forms.FormBorderStyle.None
+                    LastLocation = Me.Location
+                    Me.Location = Point.Empty
                     LastSize = Me.Size
                     Me.Size = Screen.PrimaryScreen.Bounds.Size
                     Me.TopMost = True
                 Case True
                     Me.FormBorderStyle = Windows.Forms.FormBorderStyle.Sizable
+                    Me.Location = LastLocation
                     Me.Size = LastSize
                     Me.TopMost = False
             End Select

@@ -35,14 +35,14 @@ Public Class Form1Tests
             form.Location = New Point(22, 22)
             Dim windowed = form.Size
             Raise(form, "OnKeyPress", New KeyPressEventArgs("z"c))
-            Assert.Equal(Screen.PrimaryScreen.Bounds.Size, form.Size)
+            Assert.Equal(Screen.PrimaryScreen.Bounds, form.Bounds)
             Assert.Equal(FormBorderStyle.None, form.FormBorderStyle)
             Assert.True(form.TopMost)
             Raise(form, "OnKeyPress", New KeyPressEventArgs("z"c))
-            Assert.Equal(windowed, form.Size)
+            Assert.Equal(New Rectangle(New Point(22, 22), windowed), form.Bounds)
             Raise(form, "OnKeyPress", New KeyPressEventArgs("z"c))
             Raise(form, "OnKeyDown", New KeyEventArgs(Keys.Escape))
-            Assert.Equal(windowed, form.Size)
+            Assert.Equal(New Rectangle(New Point(22, 22), windowed), form.Bounds)
             Assert.False(form.TopMost)
         End Using
     End Sub
