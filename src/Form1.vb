@@ -1,7 +1,10 @@
 Imports System.IO
 Public Class Form1
 
-    Private Sub Form1_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles Me.DragDrop
+    Private Sub Form1_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles Me.DragEnter, AxShockwaveFlash1.DragEnter
+        e.Effect = DragDropEffects.Copy
+    End Sub
+    Private Sub Form1_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles Me.DragDrop, AxShockwaveFlash1.DragDrop
         Dim Files As String() = TryCast(e.Data.GetData(DataFormats.FileDrop, True), String())
         If Files IsNot Nothing AndAlso Files.Length > 0 Then
             LoadFlash(Files(0).Replace("""", ""))

@@ -29,6 +29,18 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Public Sub DroppingFilesOnThePlayerLoadsTheFirst()
+        Using form As New Form1
+            Dim data As New DataObject(DataFormats.FileDrop, New String() {"/m/a.swf", "/m/b.swf"})
+            Dim enter As New DragEventArgs(data, 0, 0, 0, DragDropEffects.All, DragDropEffects.None)
+            Raise(form.AxShockwaveFlash1, "OnDragEnter", enter)
+            Assert.Equal(DragDropEffects.Copy, enter.Effect)
+            Raise(form.AxShockwaveFlash1, "OnDragDrop", New DragEventArgs(data, 0, 0, 0, DragDropEffects.All, DragDropEffects.Copy))
+            Assert.StartsWith("/m/a.swf" & vbLf, form.AxShockwaveFlash1.Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ZTogglesFullScreenAndEscapeLeavesIt()
         Using form As New Form1
             form.Show()
