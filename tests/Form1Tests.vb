@@ -82,7 +82,7 @@ Public Class Form1Tests
         Dim form As Form1 = Nothing
         WaitFor(Function()
                     form = Application.OpenForms.OfType(Of Form1).FirstOrDefault()
-                    Return form IsNot Nothing AndAlso form.IsHandleCreated
+                    Return form IsNot Nothing AndAlso form.AxShockwaveFlash1.Text <> ""
                 End Function)
         AppDomain.CurrentDomain.SetData("started", form.AxShockwaveFlash1.Text)
         Dim second = Process.Start("mono", """" & GetType(Form1).Assembly.Location & """ /m/next.swf")
