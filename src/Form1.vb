@@ -66,10 +66,10 @@ Public Class Form1
             Case ".SWF"
                 AxShockwaveFlash1.LoadMovie(0, URL)
             Case ".FLV"
-                AxShockwaveFlash1.FlashVars = "file=" & URL & "&stretching=uniform&controlbar=over&skin=skin.swf&quality=true&autostart=true&type=video"
+                AxShockwaveFlash1.FlashVars = "file=" & Uri.EscapeDataString(URL) & "&stretching=uniform&controlbar=over&skin=skin.swf&quality=true&autostart=true&type=video"
                 AxShockwaveFlash1.LoadMovie(0, Application.StartupPath & "\player.swf")
             Case ".MP4"
-                AxShockwaveFlash1.FlashVars = "file=" & URL & "&stretching=uniform&controlbar=over&skin=skin.swf&quality=true&autostart=true&type=video"
+                AxShockwaveFlash1.FlashVars = "file=" & Uri.EscapeDataString(URL) & "&stretching=uniform&controlbar=over&skin=skin.swf&quality=true&autostart=true&type=video"
                 AxShockwaveFlash1.LoadMovie(0, Application.StartupPath & "\player.swf")
             Case Else
                 AxShockwaveFlash1.LoadMovie(0, URL)

@@ -18,10 +18,10 @@ Public Class Form1Tests
         Using form As New Form1
             form.LoadFlash("/m/a.swf")
             Assert.StartsWith("/m/a.swf" & vbLf, form.AxShockwaveFlash1.Text)
-            For Each video In {"/m/c.flv", "/m/c.mp4"}
-                form.LoadFlash(video)
+            For Each video In {"c.flv", "c.mp4"}
+                form.LoadFlash("/m/" & video)
                 Assert.StartsWith(Application.StartupPath, form.AxShockwaveFlash1.Text)
-                Assert.Contains("player.swf" & vbLf & "file=" & video & "&", form.AxShockwaveFlash1.Text)
+                Assert.Contains("player.swf" & vbLf & "file=%2Fm%2F" & video & "&", form.AxShockwaveFlash1.Text)
             Next
             form.LoadFlash("/m/d.txt")
             Assert.StartsWith("/m/d.txt" & vbLf, form.AxShockwaveFlash1.Text)
@@ -85,10 +85,15 @@ Public Class Form1Tests
                     Return form IsNot Nothing AndAlso form.AxShockwaveFlash1.Text <> ""
                 End Function)
         AppDomain.CurrentDomain.SetData("started", form.AxShockwaveFlash1.Text)
-        Dim second = Process.Start("mono", """" & GetType(Form1).Assembly.Location & """ /m/next.swf")
-        AppDomain.CurrentDomain.SetData("second ended", second.WaitForExit(20000))
+        Dim loads As New List(Of String)
+        AddHandler form.AxShockwaveFlash1.TextChanged, Sub() loads.Add(form.AxShockwaveFlash1.Text)
+        Dim ended = True
+        For Each args In {"", "/m/next.swf"} ' a second start with no file keeps the movie
+            ended = Process.Start("mono", """" & GetType(Form1).Assembly.Location & """ " & args).WaitForExit(20000) AndAlso ended
+        Next
+        AppDomain.CurrentDomain.SetData("second ended", ended)
         WaitFor(Function() form.AxShockwaveFlash1.Text.StartsWith("/m/next.swf"))
-        AppDomain.CurrentDomain.SetData("handed on", form.AxShockwaveFlash1.Text)
+        AppDomain.CurrentDomain.SetData("handed on", String.Join("|", loads))
         form.Invoke(New Action(AddressOf form.Close))
         running.Join(10000)
     End Sub
@@ -99,7 +104,7 @@ Public Class Form1Tests
         first.DoCallBack(AddressOf RunFirstInstance)
         Assert.StartsWith(Command().Replace("""", "") & vbLf, first.GetData("started"))
         Assert.True(first.GetData("second ended"))
-        Assert.StartsWith("/m/next.swf" & vbLf, first.GetData("handed on"))
+        Assert.Equal("/m/next.swf" & vbLf, first.GetData("handed on"))
         AppDomain.Unload(first)
     End Sub
 End Class

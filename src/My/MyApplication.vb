@@ -7,7 +7,7 @@ Namespace My
                 ARGS &= S & " "
             Next
             ARGS = ARGS.TrimEnd(" "c).Replace("""", "")
-            My.Forms.Form1.LoadFlash(ARGS)
+            If ARGS <> "" Then My.Forms.Form1.LoadFlash(ARGS)
         End Sub
     End Class
 End Namespace
